@@ -1,0 +1,402 @@
+Imports System.Data.OleDb
+Imports System.Math
+Imports System.Windows.Forms
+Imports Microsoft.Win32
+'コンソールメイン処理
+
+Partial Public Class frmConsole
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lbFromM As System.Windows.Forms.Label
+    Friend WithEvents lbFromY As System.Windows.Forms.Label
+
+    '*******************************************************************************
+    '履歴表示データを読み込みする
+    '*******************************************************************************
+    Private Sub DataEdit(ByVal SQL As String, ByVal SNo As String, ByRef ICnt As Integer)
+        Dim Md1 As Boolean
+        Dim Rc1, i1, j1, RecCnt, WW1 As Integer
+
+        RecCnt = 0
+
+        '条件に一致するレコードを取得する
+        StopFlag = False
+        If (DBOpen(cn1, DBName, DBPath, SNo) = False) Then
+            End
+        End If
+
+        If (RecordCountGet(cn1, cmd1, dr1, DBName, "AccessInfo", SQL, RecCnt, SNo) = False) Then
+            End
+        End If
+
+        ' Capping example: 5 held, 3 new, WarningCount 6. Only 1 new record is read into slot 6,
+        ' the count becomes 6, and StopFlag later makes DataDisp show the stop message.
+        If (StopSw = False And AccessInfoTblCount + RecCnt > WarningCount) Then
+            RecCnt = WarningCount - AccessInfoTblCount
+            AccessInfoTblCount = WarningCount
+
+            StopFlag = True
+        Else
+            AccessInfoTblCount = AccessInfoTblCount + RecCnt
+        End If
+
+        If (AccessInfoTblCount > 0) Then
+            ' These are equal only when nothing was held before this call, so discarding the old
+            ' contents is harmless. Otherwise Preserve keeps the earlier records and the new ones
+            ' go into the added slots.
+            If (RecCnt = AccessInfoTblCount) Then
+                ReDim AccessInfoTbl(AccessInfoTblCount)
+            Else
+                ReDim Preserve AccessInfoTbl(AccessInfoTblCount)
+            End If
+
+            WW1 = 0
+
+            If (RecCnt > 0) Then
+                For Rc1 = 1 To RecCnt
+                    ' New records fill the last RecCnt slots. With 6 total and 1 new, Rc1 = 1
+                    ' gives slot 6.
+                    i1 = AccessInfoTblCount - RecCnt + Rc1
+                    If (i1 > AccessInfoTblCount) Then
+                        Exit For
+                    End If
+
+                    If (RecordGet(cn1, cmd1, dr1, DBName, "AccessInfo", SQL, WW1, SNo) = False) Then
+                        End
+                    End If
+
+                    AccessInfoSet(i1)
+
+                Next Rc1
+            End If
+        End If
+
+        If (DBClose(cn1, SNo) = False) Then
+            End
+        End If
+
+' Pass 1: an "M" record is a duplicate when a "C" record matches it on all the listed fields.
+' Dates are compared only down to the second. Kind, DeleteDate, IR, DR, BR, SR1, SR2, Rno and
+' OparationDate are not compared.
+StartCheck1:
+        Md1 = False
+        If (AccessInfoTblCount > 0) Then
+            For j1 = 1 To AccessInfoTblCount
+                i1 = j1
+                If (AccessInfoTbl(i1).Kind = "M") Then
+                    For Rc1 = 1 To AccessInfoTblCount
+                        If (AccessInfoTbl(Rc1).Kind = "C" AndAlso _
+                            AccessInfoTbl(i1).FileName = AccessInfoTbl(Rc1).FileName AndAlso _
+                            AccessInfoTbl(i1).UserName = AccessInfoTbl(Rc1).UserName AndAlso _
+                            AccessInfoTbl(i1).MachineName = AccessInfoTbl(Rc1).MachineName AndAlso _
+                            AccessInfoTbl(i1).SerialNo = AccessInfoTbl(Rc1).SerialNo AndAlso _
+                            AccessInfoTbl(i1).DriveName = AccessInfoTbl(Rc1).DriveName AndAlso _
+                            AccessInfoTbl(i1).VolLabel = AccessInfoTbl(Rc1).VolLabel AndAlso _
+                            AccessInfoTbl(i1).FileSystem = AccessInfoTbl(Rc1).FileSystem AndAlso _
+                            AccessInfoTbl(i1).FileSize = AccessInfoTbl(Rc1).FileSize AndAlso _
+                            AccessInfoTbl(i1).CreateDate.Year = AccessInfoTbl(Rc1).CreateDate.Year AndAlso _
+                            AccessInfoTbl(i1).CreateDate.Month = AccessInfoTbl(Rc1).CreateDate.Month AndAlso _
+                            AccessInfoTbl(i1).CreateDate.Day = AccessInfoTbl(Rc1).CreateDate.Day AndAlso _
+                            AccessInfoTbl(i1).CreateDate.Hour = AccessInfoTbl(Rc1).CreateDate.Hour AndAlso _
+                            AccessInfoTbl(i1).CreateDate.Minute = AccessInfoTbl(Rc1).CreateDate.Minute AndAlso _
+                            AccessInfoTbl(i1).CreateDate.Second = AccessInfoTbl(Rc1).CreateDate.Second AndAlso _
+                            AccessInfoTbl(i1).UpdateDate.Year = AccessInfoTbl(Rc1).UpdateDate.Year AndAlso _
+                            AccessInfoTbl(i1).UpdateDate.Month = AccessInfoTbl(Rc1).UpdateDate.Month AndAlso _
+                            AccessInfoTbl(i1).UpdateDate.Day = AccessInfoTbl(Rc1).UpdateDate.Day AndAlso _
+                            AccessInfoTbl(i1).UpdateDate.Hour = AccessInfoTbl(Rc1).UpdateDate.Hour AndAlso _
+                            AccessInfoTbl(i1).UpdateDate.Minute = AccessInfoTbl(Rc1).UpdateDate.Minute AndAlso _
+                            AccessInfoTbl(i1).UpdateDate.Second = AccessInfoTbl(Rc1).UpdateDate.Second) Then
+
+                            AccessInfoTbl(j1).Kind = "W"
+                            Md1 = True
+
+                            Exit For
+
+                        End If
+                    Next Rc1
+                End If
+            Next j1
+
+            If (Md1 = True) Then
+                ' Compacts in place and keeps the original order. The write slot never passes the
+                ' read slot, so no unread entry is overwritten.
+                Rc1 = 0
+                For j1 = 1 To AccessInfoTblCount
+                    i1 = j1
+                    If (AccessInfoTbl(i1).Kind <> "W") Then
+                        Rc1 = Rc1 + 1
+                        AccessInfoTbl(Rc1) = AccessInfoTbl(j1)
+                    End If
+                Next j1
+                AccessInfoTblCount = Rc1
+                If (AccessInfoTblCount > 0) Then
+                    ReDim Preserve AccessInfoTbl(AccessInfoTblCount)
+                Else
+                    ' Nothing remains, so the array is released and ICnt returns 0. Callers must
+                    ' not index AccessInfoTbl in that case.
+                    AccessInfoTbl = Nothing
+                    GoTo ExitProc1
+                End If
+
+                ' Rescans after every removal. Each repeat removes at least one entry, so the loop
+                ' ends.
+                GoTo StartCheck1
+            End If
+        End If
+
+' Pass 2: among "M" records that are equal on the same fields, all but the last copy are marked in
+' one sweep. A marked entry is no longer "M", so it cannot mark the copies after it.
+StartCheck2:
+        Md1 = False
+        If (AccessInfoTblCount > 0) Then
+            For j1 = 1 To AccessInfoTblCount
+                i1 = j1
+                If (AccessInfoTbl(i1).Kind = "M") Then
+                    For Rc1 = 1 To AccessInfoTblCount
+                        If (Rc1 <> j1 AndAlso _
+                            AccessInfoTbl(Rc1).Kind = "M" AndAlso _
+                            AccessInfoTbl(i1).FileName = AccessInfoTbl(Rc1).FileName AndAlso _
+                            AccessInfoTbl(i1).UserName = AccessInfoTbl(Rc1).UserName AndAlso _
+                            AccessInfoTbl(i1).MachineName = AccessInfoTbl(Rc1).MachineName AndAlso _
+                            AccessInfoTbl(i1).SerialNo = AccessInfoTbl(Rc1).SerialNo AndAlso _
+                            AccessInfoTbl(i1).DriveName = AccessInfoTbl(Rc1).DriveName AndAlso _
+                            AccessInfoTbl(i1).VolLabel = AccessInfoTbl(Rc1).VolLabel AndAlso _
+                            AccessInfoTbl(i1).FileSystem = AccessInfoTbl(Rc1).FileSystem AndAlso _
+                            AccessInfoTbl(i1).FileSize = AccessInfoTbl(Rc1).FileSize AndAlso _
+                            AccessInfoTbl(i1).CreateDate.Year = AccessInfoTbl(Rc1).CreateDate.Year AndAlso _
+                            AccessInfoTbl(i1).CreateDate.Month = AccessInfoTbl(Rc1).CreateDate.Month AndAlso _
+                            AccessInfoTbl(i1).CreateDate.Day = AccessInfoTbl(Rc1).CreateDate.Day AndAlso _
+                            AccessInfoTbl(i1).CreateDate.Hour = AccessInfoTbl(Rc1).CreateDate.Hour AndAlso _
+                            AccessInfoTbl(i1).CreateDate.Minute = AccessInfoTbl(Rc1).CreateDate.Minute AndAlso _
+                            AccessInfoTbl(i1).CreateDate.Second = AccessInfoTbl(Rc1).CreateDate.Second AndAlso _
+                            AccessInfoTbl(i1).UpdateDate.Year = AccessInfoTbl(Rc1).UpdateDate.Year AndAlso _
+                            AccessInfoTbl(i1).UpdateDate.Month = AccessInfoTbl(Rc1).UpdateDate.Month AndAlso _
+                            AccessInfoTbl(i1).UpdateDate.Day = AccessInfoTbl(Rc1).UpdateDate.Day AndAlso _
+                            AccessInfoTbl(i1).UpdateDate.Hour = AccessInfoTbl(Rc1).UpdateDate.Hour AndAlso _
+                            AccessInfoTbl(i1).UpdateDate.Minute = AccessInfoTbl(Rc1).UpdateDate.Minute AndAlso _
+                            AccessInfoTbl(i1).UpdateDate.Second = AccessInfoTbl(Rc1).UpdateDate.Second) Then
+
+                            AccessInfoTbl(j1).Kind = "W"
+                            Md1 = True
+
+                            Exit For
+
+                        End If
+                    Next Rc1
+                End If
+            Next j1
+
+            If (Md1 = True) Then
+                j1 = 0
+                For Rc1 = 1 To AccessInfoTblCount
+                    i1 = Rc1
+                    If (AccessInfoTbl(i1).Kind <> "W") Then
+                        j1 = j1 + 1
+                        AccessInfoTbl(j1) = AccessInfoTbl(Rc1)
+                    End If
+                Next Rc1
+                AccessInfoTblCount = j1
+                If (AccessInfoTblCount > 0) Then
+                    ReDim Preserve AccessInfoTbl(AccessInfoTblCount)
+                Else
+                    AccessInfoTbl = Nothing
+                    GoTo ExitProc1
+                End If
+
+                GoTo StartCheck2
+            End If
+        End If
+ExitProc1:
+        ICnt = AccessInfoTblCount
+    End Sub
+
+    '*******************************************************************************
+    'データ内容をリストに表示する
+    '*******************************************************************************
+    Private Sub DataDisp(ByRef LBox As Object, ByVal SortSw As Integer)
+        Dim i1 As Integer
+        Dim IOdate, SubPath, CreateDate, Descript As String
+        IOdate = "" : SubPath = "" : CreateDate = "" : Descript = ""
+
+        LBox.Items.Clear()
+
+        If (AccessInfoTblCount > 0) Then
+            If (AccessInfoTblCount > 1) Then
+                TBLSort(SortSw)
+            End If
+            For i1 = 1 To AccessInfoTblCount
+                DispEdit(i1, IOdate, SubPath, CreateDate, Descript, SortSw)
+                LBox.Items.Add(IOdate)
+                LBox.Items.Add(SubPath)
+                LBox.Items.Add(CreateDate)
+                LBox.Items.Add(Descript)
+            Next i1
+        End If
+        ' StopFlag comes from DataEdit's cap. The cap counts records before duplicates are
+        ' removed, so the message can appear even when fewer rows are shown.
+        If (StopFlag = True) Then
+            MsgBox("データ数(表示されない重複データを含む)が" + Chr(13) + Chr(10) + "警告表示数を上回りましたので処理をそこで中止しました。", , "fccConsole")
+        End If
+    End Sub
+    '*******************************************************************************
+    'データ数チェック
+    '*******************************************************************************
+    Private Function CountCheck(ByVal SQL As String, ByRef Rcnt As Integer, ByVal Sno As String) As Boolean
+        Dim CheckSw As Boolean = False
+
+        If (DBOpen(cn1, DBName, DBPath, Sno) = False) Then
+            End
+        End If
+
+        If (RecordCountGet(cn1, cmd1, dr1, DBName, "AccessInfo", SQL, Rcnt, Sno) = False) Then
+            End
+        End If
+
+        If (DBClose(cn1, Sno) = False) Then
+            End
+        End If
+
+        If (Rcnt > WarningCount) Then
+            If (MsgBox("データ数が警告表示数を上回りました。" + Chr(13) + Chr(10) + _
+                    "システムがオーバーフローする危険性があります。" + Chr(13) + Chr(10) + _
+                    "継続しますか？", MsgBoxStyle.YesNo, "fccConsole") = vbYes) Then
+
+                CheckSw = True
+            End If
+        End If
+
+        Return CheckSw
+    End Function
+
+    '*******************************************************************************
+    'データベース更新日SQL文の編集
+    '*******************************************************************************
+    Private Sub DateSQL(ByRef DSS As String)
+        DSS = ""
+        If (lbFromY.Visible = True) Then
+            DSS = "OparationDate >= #" & lbFromY.Text & "/" & lbFromM.Text & "/1# AND "
+        End If
+        DSS = DSS & "OparationDate < #"
+        If (DispToM = 12) Then
+            DSS = DSS & (DispToY + 1).ToString & "/1/1#"
+        Else
+            DSS = DSS & DispToY.ToString & "/" & (DispToM + 1).ToString & "/1#"
+        End If
+    End Sub
+
+    '*******************************************************************************
+    'ＴＢＬに設定
+    '*******************************************************************************
+    Private Sub AccessInfoSet(ByVal i As Integer)
+        Dim I0 As Integer
+
+        ' Column ordinals 0–18 must match the column order of the query behind dr1. Columns 1–3,
+        ' 9, 12–14, 17 and 18 are read with no null check. Text columns that are null become "".
+        I0 = i
+        With AccessInfoTbl(I0)
+
+            '種類
+            If (dr1.IsDBNull(0) = False) Then
+                .Kind = dr1.GetString(0)
+            Else
+                .Kind = ""
+            End If
+
+            '書込み日時
+            .CreateDate = dr1.GetDateTime(1)
+
+            '更新日時
+            .UpdateDate = dr1.GetDateTime(2)
+
+            '消去日時
+            .DeleteDate = dr1.GetDateTime(3)
+
+            'ドライブ名
+            If (dr1.IsDBNull(4) = False) Then
+                .DriveName = dr1.GetString(4)
+            Else
+                .DriveName = ""
+            End If
+
+            'ボリューム名
+            If (dr1.IsDBNull(5) = False) Then
+                .VolLabel = dr1.GetString(5)
+            Else
+                .VolLabel = ""
+            End If
+
+            'ファイルシステム
+            If (dr1.IsDBNull(6) = False) Then
+                .FileSystem = dr1.GetString(6)
+            Else
+                .FileSystem = ""
+            End If
+
+            'シリアル番号
+            If (dr1.IsDBNull(7) = False) Then
+                .SerialNo = dr1.GetString(7)
+            Else
+                .SerialNo = ""
+            End If
+
+            'ファイル名
+            If (dr1.IsDBNull(8) = False) Then
+                .FileName = dr1.GetString(8)
+            Else
+                .FileName = ""
+            End If
+
+            'ファイルサイズ
+            .FileSize = dr1.GetInt32(9)
+
+            'ユーザー名
+            If (dr1.IsDBNull(10) = False) Then
+                .UserName = dr1.GetString(10)
+            Else
+                .UserName = ""
+            End If
+
+            'マシン名
+            If (dr1.IsDBNull(11) = False) Then
+                .MachineName = dr1.GetString(11)
+            Else
+                .MachineName = ""
+            End If
+
+            'ＩＲ
+            .IR = dr1.GetInt32(12)
+
+            'ＤＲ
+            .DR = dr1.GetDateTime(13)
+
+            'ＢＲ
+            .BR = dr1.GetBoolean(14)
+
+            'ＳＲ１
+            If (dr1.IsDBNull(15) = False) Then
+                .SR1 = dr1.GetString(15)
+            Else
+                .SR1 = ""
+            End If
+
+            'ＳＲ２
+            If (dr1.IsDBNull(16) = False) Then
+                .SR2 = dr1.GetString(16)
+            Else
+                .SR2 = ""
+            End If
+
+            'レコード番号
+            .Rno = dr1.GetInt32(17)
+
+            '操作日時
+            .OparationDate = dr1.GetDateTime(18)
+
+            '対象セクション
+            .TargetSection = SelectSection
+
+        End With
+
+    End Sub
+
+End Class
