@@ -308,7 +308,7 @@ Partial Public Class frmConsole
 #End Region
 
 #Region "タブ"
-    Private Sub Tab_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Tab_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tab.Click, btnReRead.Click
         ' DispDataS still holds the previous tab's value while ReDraw runs. It becomes the tab
         ' index plus one, so the first tab gives 1 and no selection (-1) gives 0, which the print
         ' preview treats as nothing displayed.
@@ -319,7 +319,7 @@ Partial Public Class frmConsole
 #End Region
 
 #Region "指定種別 設定"
-    Private Sub ButtonUserAssign_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ButtonUserAssign_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonUserAssign.Click
         ' This button shares its dialog with the OP user button, and OPFlag is the only thing set
         ' differently before the dialog opens.
         OPFlag = False
@@ -344,7 +344,7 @@ Partial Public Class frmConsole
         End Select
     End Sub
 
-    Private Sub ButtonMachineAssign_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ButtonMachineAssign_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonMachineAssign.Click
         ' Shares its dialog with the OP machine button, with OPFlag set to False here.
         OPFlag = False
         frmMachineAssign.ShowDialog()
@@ -367,7 +367,7 @@ Partial Public Class frmConsole
 
         End Select
     End Sub
-    Private Sub ButtonOPUserAssign_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ButtonOPUserAssign_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonOPUserAssign.Click
         ' OPFlag is True here, which sets the OP user selection apart from the normal user button
         ' using the same dialog.
         OPFlag = True
@@ -391,7 +391,7 @@ Partial Public Class frmConsole
         End Select
     End Sub
 
-    Private Sub ButtonOPMachineAssign_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ButtonOPMachineAssign_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonOPMachineAssign.Click
         OPFlag = True
         frmMachineAssign.ShowDialog()
         frmMachineAssign.Close()
@@ -416,7 +416,7 @@ Partial Public Class frmConsole
 #End Region
 
 #Region "印刷"
-    Private Sub プレビューZToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub プレビューZToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles プレビューZToolStripMenuItem.Click
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
         ' DoEvents lets the wait cursor appear before PrintEdit starts its work.
         System.Windows.Forms.Application.DoEvents()
@@ -438,6 +438,49 @@ Partial Public Class frmConsole
         PreView.ShowDialog()
         PreView.Close()
 
+    End Sub
+
+    Private PrintLines() As String
+    Private PrintLineNo As Integer
+
+    '*******************************************************************************
+    '表示中のリストを印刷データにする
+    '*******************************************************************************
+    Private Sub PrintEdit()
+        Dim LBox As ListBox = TabListBox(DispDataS - 1)
+        Dim Item As Object
+
+        PrintData = ""
+        If LBox Is Nothing Then Exit Sub
+        For Each Item In LBox.Items
+            PrintData = PrintData & Item.ToString & vbCrLf
+        Next
+    End Sub
+
+    '*******************************************************************************
+    '印刷データをPrintDocument1に渡す
+    '*******************************************************************************
+    Private Sub PrintFinalEdit()
+        PrintLines = Split(PrintData.Substring(0, PrintData.Length - 2), vbCrLf)
+        PrintDocument1.DocumentName = "fccConsole"
+        PreView.Document = PrintDocument1
+    End Sub
+
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        PrintLineNo = 0
+    End Sub
+
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        Dim LineH As Single = Tab.Font.GetHeight(e.Graphics)
+        Dim Y As Single = e.MarginBounds.Top
+
+        ' 1ページに入るだけ印字し、残りは次のページへ
+        Do While PrintLineNo < PrintLines.Length AndAlso Y + LineH <= e.MarginBounds.Bottom
+            e.Graphics.DrawString(PrintLines(PrintLineNo), Tab.Font, System.Drawing.Brushes.Black, e.MarginBounds.Left, Y)
+            Y = Y + LineH
+            PrintLineNo = PrintLineNo + 1
+        Loop
+        e.HasMorePages = PrintLineNo < PrintLines.Length
     End Sub
 
 #End Region

@@ -1,5 +1,18 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmConsole
     Inherits System.Windows.Forms.Form
+
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Windows フォーム デザイナで必要です。
+    Private components As System.ComponentModel.IContainer
 
 #Region "Windows フォーム デザイナで生成されたコード "
 
@@ -550,7 +563,7 @@ Partial Class frmConsole
         Me.lbIchiran.ItemHeight = 12
         Me.lbIchiran.Location = New System.Drawing.Point(0, 37)
         Me.lbIchiran.Name = "lbIchiran"
-        Me.lbIchiran.Size = New System.Drawing.Size(120, 86)
+        Me.lbIchiran.Size = New System.Drawing.Size(704, 257)
         Me.lbIchiran.TabIndex = 0
         '
         'TP2
@@ -629,7 +642,7 @@ Partial Class frmConsole
         Me.lbUIchiran.ItemHeight = 12
         Me.lbUIchiran.Location = New System.Drawing.Point(0, 37)
         Me.lbUIchiran.Name = "lbUIchiran"
-        Me.lbUIchiran.Size = New System.Drawing.Size(120, 86)
+        Me.lbUIchiran.Size = New System.Drawing.Size(704, 257)
         Me.lbUIchiran.TabIndex = 1
         '
         'TP3
@@ -708,7 +721,7 @@ Partial Class frmConsole
         Me.lbMIchiran.ItemHeight = 12
         Me.lbMIchiran.Location = New System.Drawing.Point(0, 37)
         Me.lbMIchiran.Name = "lbMIchiran"
-        Me.lbMIchiran.Size = New System.Drawing.Size(120, 86)
+        Me.lbMIchiran.Size = New System.Drawing.Size(704, 257)
         Me.lbMIchiran.TabIndex = 2
         '
         'TP4
@@ -733,7 +746,7 @@ Partial Class frmConsole
         Me.lbOP.ItemHeight = 12
         Me.lbOP.Location = New System.Drawing.Point(0, 37)
         Me.lbOP.Name = "lbOP"
-        Me.lbOP.Size = New System.Drawing.Size(120, 86)
+        Me.lbOP.Size = New System.Drawing.Size(704, 257)
         Me.lbOP.TabIndex = 4
         '
         'POP
@@ -869,7 +882,7 @@ Partial Class frmConsole
         Me.lbOPUIchiran.ItemHeight = 12
         Me.lbOPUIchiran.Location = New System.Drawing.Point(0, 37)
         Me.lbOPUIchiran.Name = "lbOPUIchiran"
-        Me.lbOPUIchiran.Size = New System.Drawing.Size(120, 86)
+        Me.lbOPUIchiran.Size = New System.Drawing.Size(704, 257)
         Me.lbOPUIchiran.TabIndex = 3
         '
         'TP6
@@ -960,7 +973,7 @@ Partial Class frmConsole
         Me.lbOPMIchiran.ItemHeight = 12
         Me.lbOPMIchiran.Location = New System.Drawing.Point(0, 37)
         Me.lbOPMIchiran.Name = "lbOPMIchiran"
-        Me.lbOPMIchiran.Size = New System.Drawing.Size(120, 86)
+        Me.lbOPMIchiran.Size = New System.Drawing.Size(704, 257)
         Me.lbOPMIchiran.TabIndex = 5
         '
         'TP7
@@ -1046,7 +1059,7 @@ Partial Class frmConsole
         Me.lbFile.ItemHeight = 12
         Me.lbFile.Location = New System.Drawing.Point(0, 37)
         Me.lbFile.Name = "lbFile"
-        Me.lbFile.Size = New System.Drawing.Size(120, 86)
+        Me.lbFile.Size = New System.Drawing.Size(704, 257)
         Me.lbFile.TabIndex = 2
         '
         'Button1
@@ -1118,5 +1131,100 @@ Partial Class frmConsole
         Me.PerformLayout()
 
     End Sub
+    Friend WithEvents Menus As System.Windows.Forms.MenuStrip
+    Friend WithEvents ファイルFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents プレビューZToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 印刷PToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents プリンタの設定RToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CSV出力VToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents 終了XToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ユーティリティHToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItemBusyo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItemMember As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuUserRealName As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuUserList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents マシン登録ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuMachineRealName As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuMachineList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuItemDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuItemDeleteCondition As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuItemWNo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ヘルプHToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DriveSensorManagementのヘルプToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents バージョン情報AToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents P1 As System.Windows.Forms.Panel
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents btnReRead As System.Windows.Forms.Button
+    Friend WithEvents BtnMDwn As System.Windows.Forms.Button
+    Friend WithEvents btnMUp As System.Windows.Forms.Button
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents lbToM As System.Windows.Forms.Label
+    Friend WithEvents btnYDwn As System.Windows.Forms.Button
+    Friend WithEvents btnYUp As System.Windows.Forms.Button
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents lbToY As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents CB1 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TP1 As System.Windows.Forms.TabPage
+    Friend WithEvents PIchiran As System.Windows.Forms.Panel
+    Friend WithEvents chkIUS As System.Windows.Forms.CheckBox
+    Friend WithEvents chkIMS As System.Windows.Forms.CheckBox
+    Friend WithEvents lbIchiran As System.Windows.Forms.ListBox
+    Friend WithEvents TP2 As System.Windows.Forms.TabPage
+    Friend WithEvents PUIchiran As System.Windows.Forms.Panel
+    Friend WithEvents ButtonUserAssign As System.Windows.Forms.Button
+    Friend WithEvents chkUIUS As System.Windows.Forms.CheckBox
+    Friend WithEvents chkUIMS As System.Windows.Forms.CheckBox
+    Friend WithEvents lbUIchiran As System.Windows.Forms.ListBox
+    Friend WithEvents TP3 As System.Windows.Forms.TabPage
+    Friend WithEvents PMIchiran As System.Windows.Forms.Panel
+    Friend WithEvents ButtonMachineAssign As System.Windows.Forms.Button
+    Friend WithEvents chkMIUS As System.Windows.Forms.CheckBox
+    Friend WithEvents chkMIMS As System.Windows.Forms.CheckBox
+    Friend WithEvents lbMIchiran As System.Windows.Forms.ListBox
+    Friend WithEvents TP4 As System.Windows.Forms.TabPage
+    Friend WithEvents lbOP As System.Windows.Forms.ListBox
+    Friend WithEvents POP As System.Windows.Forms.Panel
+    Friend WithEvents CBOP As System.Windows.Forms.ComboBox
+    Friend WithEvents chkUOP As System.Windows.Forms.CheckBox
+    Friend WithEvents chkMOP As System.Windows.Forms.CheckBox
+    Friend WithEvents TP5 As System.Windows.Forms.TabPage
+    Friend WithEvents POPUIchiran As System.Windows.Forms.Panel
+    Friend WithEvents CBOPU As System.Windows.Forms.ComboBox
+    Friend WithEvents ButtonOPUserAssign As System.Windows.Forms.Button
+    Friend WithEvents chkOPUIUS As System.Windows.Forms.CheckBox
+    Friend WithEvents chkOPUIMS As System.Windows.Forms.CheckBox
+    Friend WithEvents lbOPUIchiran As System.Windows.Forms.ListBox
+    Friend WithEvents TP6 As System.Windows.Forms.TabPage
+    Friend WithEvents POPMIchiran As System.Windows.Forms.Panel
+    Friend WithEvents CBOPM As System.Windows.Forms.ComboBox
+    Friend WithEvents ButtonOPMachineAssign As System.Windows.Forms.Button
+    Friend WithEvents chkOPMIUS As System.Windows.Forms.CheckBox
+    Friend WithEvents chkOPMIMS As System.Windows.Forms.CheckBox
+    Friend WithEvents lbOPMIchiran As System.Windows.Forms.ListBox
+    Friend WithEvents TP7 As System.Windows.Forms.TabPage
+    Friend WithEvents PFile As System.Windows.Forms.Panel
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txtFName As System.Windows.Forms.TextBox
+    Friend WithEvents chkFUS As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFMS As System.Windows.Forms.CheckBox
+    Friend WithEvents lbFile As System.Windows.Forms.ListBox
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents PageSetupDialog1 As System.Windows.Forms.PageSetupDialog
+    Friend WithEvents SFD As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents OFD As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents NotifyIcon1 As System.Windows.Forms.NotifyIcon
 #End Region
 End Class

@@ -399,4 +399,245 @@ ExitProc1:
 
     End Sub
 
+    '*******************************************************************************
+    '起動時の設定
+    '*******************************************************************************
+    Private Sub frmConsole_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim ConfigWk As String
+
+        ' fccOldDataCleanUpと同じデータベース
+        DBPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\FileCreateChecker"
+        DBName = "fccDatabase"
+
+        ' 警告表示数
+        WarningCount = DefaultWarningCount
+        Try
+            ConfigWk = New System.Configuration.AppSettingsReader().GetValue("WarningCount", GetType(String)).ToString()
+            If IsNumeric(ConfigWk) Then
+                WarningCount = Integer.Parse(ConfigWk)
+            End If
+        Catch ex As Exception
+
+        End Try
+
+        ' 表示期間は今月まで
+        DispToY = Now.Year
+        DispToM = Now.Month
+        CB1.SelectedIndex = 0
+        PeriodSet()
+    End Sub
+
+    '*******************************************************************************
+    '表示期間の設定
+    '*******************************************************************************
+    Private Sub PeriodSet()
+        Dim Span As Integer
+        Dim FromDate As Date
+
+        lbToY.Text = DispToY.ToString
+        lbToM.Text = DispToM.ToString
+
+        ' 何ヶ月分か（0はすべて）
+        Select Case CB1.SelectedIndex
+            Case 11
+                Span = 12
+            Case 12
+                Span = 24
+            Case 13
+                Span = 0
+            Case Else
+                Span = Max(CB1.SelectedIndex, 0) + 1
+        End Select
+
+        lbFromY.Visible = (Span > 0)
+        Label2.Visible = (Span > 0)
+        lbFromM.Visible = (Span > 0)
+        Label3.Visible = (Span > 0)
+        If Span > 0 Then
+            FromDate = DateSerial(DispToY, DispToM - Span + 1, 1)
+            lbFromY.Text = FromDate.Year.ToString
+            lbFromM.Text = FromDate.Month.ToString
+        End If
+    End Sub
+
+    Private Sub CB1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CB1.SelectedIndexChanged
+        PeriodSet()
+    End Sub
+
+    ' 表示する月を年または月単位で上げ下げする
+    Private Sub PeriodButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnYUp.Click, btnYDwn.Click, btnMUp.Click, BtnMDwn.Click
+        Dim Months As Integer
+        Dim ToDate As Date
+
+        If sender Is btnYUp Then
+            Months = 12
+        ElseIf sender Is btnYDwn Then
+            Months = -12
+        ElseIf sender Is btnMUp Then
+            Months = 1
+        Else
+            Months = -1
+        End If
+        ToDate = DateSerial(DispToY, DispToM + Months, 1)
+        DispToY = ToDate.Year
+        DispToM = ToDate.Month
+        PeriodSet()
+    End Sub
+
+    '*******************************************************************************
+    'タブのリスト
+    '*******************************************************************************
+    Private Function TabListBox(ByVal Index As Integer) As ListBox
+        Select Case Index
+            Case 0 : Return lbIchiran
+            Case 1 : Return lbUIchiran
+            Case 2 : Return lbMIchiran
+            Case 3 : Return lbOP
+            Case 4 : Return lbOPUIchiran
+            Case 5 : Return lbOPMIchiran
+            Case 6 : Return lbFile
+        End Select
+        Return Nothing
+    End Function
+
+    '*******************************************************************************
+    '操作の種別（全ては""）
+    '*******************************************************************************
+    Private Function OPKind(ByVal Text As String) As String
+        Select Case Text
+            Case "ファイル作成" : Return "C"
+            Case "ファイル更新、上書き" : Return "M"
+            Case "ファイル削除" : Return "D"
+            Case "ファイル名変更" : Return "R"
+            Case "fccWatcher終了" : Return "X"
+            Case "fccWatcher作動監視プログラム終了" : Return "Y"
+            Case "fccWatcher Uninstall" : Return "U"
+        End Select
+        Return ""
+    End Function
+
+    ' cmd1 のパラメータを置き換える
+    Private Sub ParamSet(ByVal Values As List(Of Object))
+        cmd1.Parameters.Clear()
+        For Each Value As Object In Values
+            cmd1.Parameters.AddWithValue("?", Value)
+        Next
+    End Sub
+
+    '*******************************************************************************
+    '表示中のタブを再表示する
+    '*******************************************************************************
+    Private Sub ReDraw()
+        Dim SQL As String = ""
+        Dim Rcnt, ICnt As Integer
+        Dim LBox As ListBox = TabListBox(Tab.SelectedIndex)
+        Dim Kind As String = ""
+        Dim Values As New List(Of Object)
+        ' 指定先ごとの条件、値、部署名
+        Dim PartSQL As New List(Of String)
+        Dim PartValue As New List(Of Object)
+        Dim PartSection As New List(Of String)
+        Dim AssignKind, i As Integer
+        Dim Names() As String = Nothing
+        Dim Sections() As String = Nothing
+        Dim NameColumn As String = "UserName"
+        Dim MemberTable As String = "UserSection"
+
+        If LBox Is Nothing Then Exit Sub
+
+        AccessInfoTblCount = 0
+        AccessInfoTbl = Nothing
+        SelectSection = ""
+
+        Select Case Tab.SelectedIndex
+            Case 0
+                IMSort = chkIMS.Checked : IUSort = chkIUS.Checked
+            Case 1
+                IMSort = chkUIMS.Checked : IUSort = chkUIUS.Checked
+                AssignKind = UserAssignKind
+                If UserInfoCnt > 0 Then Names = (From u In UserInfoTbl.Skip(1).Take(UserInfoCnt) Select u.UserName).ToArray()
+                If SectionInfoCnt > 0 Then Sections = (From t In SectionInfoTbl.Skip(1).Take(SectionInfoCnt) Select t.SectionName).ToArray()
+            Case 2
+                IMSort = chkMIMS.Checked : IUSort = chkMIUS.Checked
+                AssignKind = MachineAssignKind
+                If MachineInfoCnt > 0 Then Names = (From m In MachineInfoTbl.Skip(1).Take(MachineInfoCnt) Select m.MachineName).ToArray()
+                If MSectionInfoCnt > 0 Then Sections = (From t In MSectionInfotbl.Skip(1).Take(MSectionInfoCnt) Select t.SectionName).ToArray()
+                NameColumn = "MachineName" : MemberTable = "MachineSection"
+            Case 3
+                IMSort = chkMOP.Checked : IUSort = chkUOP.Checked
+                Kind = OPKind(CBOP.Text)
+            Case 4
+                IMSort = chkOPUIMS.Checked : IUSort = chkOPUIUS.Checked
+                Kind = OPKind(CBOPU.Text)
+                AssignKind = OPUserAssignKind
+                If OPUserInfoCnt > 0 Then Names = (From u In OPUserInfoTbl.Skip(1).Take(OPUserInfoCnt) Select u.UserName).ToArray()
+                If OPSectionInfoCnt > 0 Then Sections = (From t In OPSectionInfoTbl.Skip(1).Take(OPSectionInfoCnt) Select t.SectionName).ToArray()
+            Case 5
+                IMSort = chkOPMIMS.Checked : IUSort = chkOPMIUS.Checked
+                Kind = OPKind(CBOPM.Text)
+                AssignKind = OPMachineAssignKind
+                If OPMachineInfoCnt > 0 Then Names = (From m In OPMachineInfoTbl.Skip(1).Take(OPMachineInfoCnt) Select m.MachineName).ToArray()
+                If OPMSectionInfoCnt > 0 Then Sections = (From t In OPMSectionInfoTbl.Skip(1).Take(OPMSectionInfoCnt) Select t.SectionName).ToArray()
+                NameColumn = "MachineName" : MemberTable = "MachineSection"
+            Case 6
+                IMSort = chkFMS.Checked : IUSort = chkFUS.Checked
+        End Select
+
+        DateSQL(SQL)
+        If Kind <> "" Then
+            SQL = SQL & " AND Kind = ?"
+            Values.Add(Kind)
+        End If
+        If Tab.SelectedIndex = 6 Then
+            SQL = SQL & " AND FileName LIKE ?"
+            Values.Add("%" & txtFName.Text & "%")
+        End If
+
+        ' ユーザ、マシンのタブは指定先ごとに読む（指定がなければ表示しない）
+        Select Case Tab.SelectedIndex
+            Case 1, 2, 4, 5
+                If AssignKind = 1 AndAlso Names IsNot Nothing Then
+                    For i = 0 To Names.Length - 1
+                        PartSQL.Add(NameColumn & " = ?") : PartValue.Add(Names(i)) : PartSection.Add("")
+                    Next
+                ElseIf (AssignKind = 2 Or AssignKind = 3) AndAlso Sections IsNot Nothing Then
+                    For i = 0 To Sections.Length - 1
+                        PartSQL.Add(NameColumn & " IN (SELECT " & NameColumn & " FROM " & MemberTable & " WHERE SectionName = ?)")
+                        PartValue.Add(Sections(i)) : PartSection.Add(Sections(i))
+                    Next
+                Else
+                    DataDisp(LBox, 0)
+                    Exit Sub
+                End If
+            Case Else
+                PartSQL.Add("") : PartValue.Add(Nothing) : PartSection.Add("")
+        End Select
+
+        ' 全体のデータ数を確認する
+        If PartSQL(0) = "" Then
+            ParamSet(Values)
+            StopSw = CountCheck(SQL, Rcnt, "ReDraw")
+        Else
+            ParamSet(Values.Concat(PartValue).ToList())
+            StopSw = CountCheck(SQL & " AND (" & String.Join(" OR ", PartSQL) & ")", Rcnt, "ReDraw")
+        End If
+
+        For i = 0 To PartSQL.Count - 1
+            If PartSQL(i) = "" Then
+                ParamSet(Values)
+                DataEdit(SQL, "ReDraw", ICnt)
+            Else
+                ParamSet(Values.Concat({PartValue(i)}).ToList())
+                SelectSection = PartSection(i)
+                DataEdit(SQL & " AND " & PartSQL(i), "ReDraw", ICnt)
+            End If
+            If StopFlag Then Exit For
+        Next
+
+        ' ソート順 0:操作日時 1:マシン名 2:ユーザ名
+        DataDisp(LBox, If(IMSort, 1, If(IUSort, 2, 0)))
+        SelectSection = ""
+        cmd1.Parameters.Clear()
+    End Sub
+
 End Class
