@@ -4,8 +4,8 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 
-packages="mono-runtime libmono-system-windows-forms4.0-cil libmono-system-data4.0-cil libmono-system-configuration4.0-cil
-  libmono-sqlite4.0-cil sqlite3 gcc libc6-dev xvfb xauth cups cups-client printer-driver-cups-pdf faketime"
+packages="mono-runtime libmono-system-windows-forms4.0-cil libmono-system-data4.0-cil libmono-system-configuration4.0-cil libmono-system-xml-linq4.0-cil
+  mono-devel libmono-sqlite4.0-cil sqlite3 gcc libc6-dev xvfb xauth cups cups-client printer-driver-cups-pdf faketime"
 if ! dpkg -s $packages >/dev/null 2>&1; then
     apt-get update -qq
     DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $packages >/dev/null
