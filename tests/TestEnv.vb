@@ -110,9 +110,17 @@ Module TestEnv
         Return p
     End Function
 
+    ''' <summary>Ends a program and what it started (faketime runs mono as its child).</summary>
     Public Sub StopProcess(ByVal p As Process)
-        If Not p.HasExited Then p.Kill()
-        p.WaitForExit()
+        If Not p.HasExited Then
+            Process.Start("pkill", "-KILL -P " & p.Id).WaitForExit()
+            Try
+                p.Kill()
+            Catch ex As InvalidOperationException
+                ' 子が終わり、すでに終了している
+            End Try
+        End If
+        p.WaitForExit(10000)
     End Sub
 
     Public Function WaitFor(ByVal Condition As Func(Of Boolean), ByVal Seconds As Integer) As Boolean
