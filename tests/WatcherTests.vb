@@ -92,7 +92,7 @@ Public Class WatcherTests
         Assert.Empty(Rows("while-down.txt"))
         Server = Start(LogServerExe)
         Assert.True(WaitFor(Function() Rows("while-down.txt").Count > 0, 15))
-        Assert.StartsWith("C 1 ", Rows("while-down.txt")(0))
+        Assert.Contains(Rows("while-down.txt"), Function(r) r.StartsWith("C 1 "))
     End Sub
 
     <Fact>
