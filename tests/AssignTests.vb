@@ -36,11 +36,6 @@ Public Class AssignTests
             End Sub)
     End Function
 
-    ' The record header lines (the first of each four) of a list box.
-    Private Shared Function Headers(ByVal Box As ListBox) As List(Of String)
-        Return Lines(Box).Where(Function(l, i) i Mod 4 = 0).ToList()
-    End Function
-
     <Fact>
     Public Sub UserAssignListsOnlyTheChosenUsers()
         Fill()

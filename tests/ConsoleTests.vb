@@ -6,11 +6,6 @@ Public Class ConsoleTests
 
     Private ReadOnly ThisMonth As Date = DateSerial(Now.Year, Now.Month, 1)
 
-    ' The record header lines (the first of each four) of a list box.
-    Private Shared Function Headers(ByVal Box As ListBox) As List(Of String)
-        Return Lines(Box).Where(Function(l, i) i Mod 4 = 0).ToList()
-    End Function
-
     <Fact>
     Public Sub WindowOpensWithTheCurrentMonth()
         ResetDb()

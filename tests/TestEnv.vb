@@ -204,4 +204,9 @@ Module TestEnv
         Return Box.Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToList()
     End Function
 
+    ''' <summary>The record header lines (the first of each four) of a list box.</summary>
+    Public Function Headers(ByVal Box As ListBox) As List(Of String)
+        Return Lines(Box).Where(Function(l, i) i Mod 4 = 0).ToList()
+    End Function
+
 End Module
