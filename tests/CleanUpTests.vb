@@ -117,6 +117,8 @@ Public Class CleanUpTests
     Public Sub WorkingFlagIsSetWhileThePurgeHasTheDatabase()
         ResetDb()
         Settings("10", "0", "12")
+        ' SetReg adds the entry that the file lacks.
+        File.WriteAllLines(SregFile("Server"), File.ReadAllLines(SregFile("Server")).Where(Function(l) Not l.StartsWith("CleanUpworking")))
         AddRow("C", "/w/old", 1, "u", "m", Base.AddMonths(-13))
         ' The test holds the database, so the purge waits with it open.
         Using Holder As New OleDbConnection("Data Source=" & DbFile)
