@@ -58,7 +58,11 @@ Public Class WatcherTests
         Process.Start("mv", Path.Combine(Folder, "f.txt") & " " & Path.Combine(Folder, "g.txt")).WaitForExit()
         Threading.Thread.Sleep(500)
         File.Delete(Path.Combine(Folder, "g.txt"))
-        Assert.True(WaitFor(Function() Rows("g.txt").Contains("D 0" & Who), 15), String.Join(",", Rows("g.txt")))
+        ' the R and D records of one send tick are stored one by one: wait for both
+        Assert.True(WaitFor(Function()
+                                Dim Stored As List(Of String) = Rows("g.txt")
+                                Return Stored.Contains("D 0" & Who) AndAlso Stored.Exists(Function(r) r.StartsWith("R "))
+                            End Function, 15), String.Join(",", Rows("g.txt")))
         Assert.Contains("C 5" & Who, Rows("f.txt"))
         Assert.Contains(Rows("f.txt"), Function(r) r.StartsWith("M "))
         Assert.Equal({"R", "D"}, Rows("g.txt").Select(Function(r) r.Split(" "c)(0)).ToArray())
