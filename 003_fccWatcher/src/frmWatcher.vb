@@ -228,29 +228,16 @@ Public Class frmWatcher
     '******************************************************
     Private Sub frmWatcher_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         Dim i As Integer
-        Dim Log As New RetrieverData.LogFmt_STR
 
         SendTimer.Stop()
         For Each fsw As FileSystemWatcher In Watchers
             fsw.EnableRaisingEvents = False
         Next
-        With Log
-            .Kind = "X"
-            .CreateDate = Now
-            .UpdateDate = .CreateDate
-            .DeleteDate = .CreateDate
-            .OparationDate = .CreateDate
-            .DriveName = ""
-            .VolLabel = ""
-            .FileSystem = ""
-            .SerialNo = ""
-            .FileName = ""
-            .UserName = UserName
-            .MachineName = MachineName
-        End With
+        ' ファイル名のない終了レコード
+        Dim EndRecord As String = RecordEdit("X", "", Now)
         ' 送れなければ EndIntvl 秒おきに KickLoop 回まで
         For i = 1 To KickLoop
-            If DataSend() AndAlso Send(LogRecordEdit(Log)) Then Exit For
+            If DataSend() AndAlso Send(EndRecord) Then Exit For
             System.Threading.Thread.Sleep(EndIntvl * 1000)
         Next
         EndFlag = True
