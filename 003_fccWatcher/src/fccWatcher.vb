@@ -257,11 +257,15 @@ Module fccWatcher
         ProcessAliveCheck = False
         For Each lp In lps
             'プロセスの名前を表示
-            If lp.ProcessName = Mid(myName, 1, ExeLength - 4) Then
-                ProcessID = lp.Id
-                ProcessAliveCheck = True
-                Exit For
-            End If
+            Try
+                If lp.ProcessName = Mid(myName, 1, ExeLength - 4) Then
+                    ProcessID = lp.Id
+                    ProcessAliveCheck = True
+                    Exit For
+                End If
+            Catch ex As InvalidOperationException
+                '名前を読む前に終了したプロセスは対象外
+            End Try
         Next
     End Function
 
