@@ -913,7 +913,7 @@ Partial Class frmConsole
         'CBOPM
         '
         Me.CBOPM.FormattingEnabled = True
-        Me.CBOPM.Items.AddRange(New Object() {"全て", "ファイル作成", "全て", "ファイル作成", "ファイル更新、上書き", "ファイル削除", "ファイル名変更", "fccWatcher終了", "fccWatcher作動監視プログラム終了", "fccWatcher Uninstall", "ファイル削除", "ファイル名変更", "fccWatcher終了", "fccWatcher作動監視プログラム終了", "fccWatcher Uninstall"})
+        Me.CBOPM.Items.AddRange(New Object() {"全て", "ファイル作成", "ファイル更新、上書き", "ファイル削除", "ファイル名変更", "fccWatcher終了", "fccWatcher作動監視プログラム終了", "fccWatcher Uninstall"})
         Me.CBOPM.Location = New System.Drawing.Point(218, 7)
         Me.CBOPM.MaxDropDownItems = 12
         Me.CBOPM.Name = "CBOPM"
