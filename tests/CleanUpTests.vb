@@ -55,6 +55,24 @@ Public Class CleanUpTests
     End Sub
 
     <Fact>
+    Public Sub PurgeCutoffIsReadAlikeOnADayFirstMachine()
+        ' en-GB writes 5 September 2025 as 05/09/2025, which Jet reads as 9 May.
+        ResetDb()
+        Settings("10", "0", "6")
+        AddRow("C", "/w/old", 1, "u", "m", New Date(2025, 7, 1))
+        AddRow("C", "/w/kept", 1, "u", "m", New Date(2025, 10, 1))
+        Environment.SetEnvironmentVariable("LC_ALL", "en_GB.UTF-8")
+        Try
+            Run(New Date(2026, 3, 5, 10, 0, 0))
+        Finally
+            Environment.SetEnvironmentVariable("LC_ALL", Nothing)
+        End Try
+        Assert.True(WaitFor(Function() Count("FileName = '/w/old'") = 0, 20), "not purged")
+        StopRequest()
+        Assert.Equal({"C /w/kept"}, Names())
+    End Sub
+
+    <Fact>
     Public Sub EmptyTimerSettingsKeepTheDefaults()
         ' Defaults: 3 o'clock on Mondays, rows older than 12 months.
         Dim Monday As Date = Today.AddDays((8 - Today.DayOfWeek) Mod 7).AddHours(3)
@@ -111,6 +129,12 @@ Public Class CleanUpTests
         Assert.False(Program.HasExited)
         StopRequest()
         Assert.Equal("0", ReadSreg("Server", "CleanUpEndRequerst"))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRegXOfAMissingKeyReturns()
+        Dim RegAccess As Type = Reflection.Assembly.LoadFrom(CleanUpExe).GetType("fccOldDataCleanUp.RegAccess7")
+        Assert.True(CBool(RegAccess.GetMethod("DeleteRegX").Invoke(Nothing, New Object() {"Software\FileCreateChecker\NoSuchKey", "x"})))
     End Sub
 
     <Fact>

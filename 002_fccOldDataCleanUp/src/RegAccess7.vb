@@ -51,8 +51,8 @@ Module RegAccess7
 
         Rslt = True
         Try
-            ' The API's return value is ignored, so Rslt is False only when the call throws.
-            WritePrivateProfileString(ApName, KeyName, Param, Filename)
+            ' The API returns 0 when it could not write, and Rslt is then False, as when the call throws.
+            If WritePrivateProfileString(ApName, KeyName, Param, Filename) = 0 Then Rslt = False
         Catch ex As Exception
             Rslt = False
         End Try
@@ -189,6 +189,8 @@ Module RegAccess7
         Dim ky As Microsoft.Win32.RegistryKey
 
         ky = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(key, True)
+        ' A missing key has nothing to delete.
+        If ky Is Nothing Then Return True
         ' Removes both the value and a subkey with the same name. A missing value or subkey is not
         ' an error.
         ky.DeleteValue(nm, False)

@@ -71,7 +71,7 @@ Module fccOldDataCleanUp
                                                                                         LogCount, "802") = True Then
                                 If LogCount > 0 Then
                                     RcrdPtr = 0
-                                    ' RcrdPtr stays 0 here and is not advanced in this loop.
+                                    ' RecordGet moves RcrdPtr on, so each turn reads the next row.
                                     For CheckCount = 1 To LogCount
                                         If DBFunctionFccR.RecordGet(DBFunctionFccR.cn1, DBFunctionFccR.cmd1, DBFunctionFccR.dr1, ServerData.DBName, _
                                                                                         "AccessInfo", "Kind = 'M'", _
@@ -272,9 +272,9 @@ Module fccOldDataCleanUp
             ' Get old date
             RetentionStartDate = Now.AddMonths(-TimerMonth)
             ' The cutoff is the current time moved back TimerMonth months; with 12, rows stamped
-            ' more than a year before now are removed. Format with no style gives the current
-            ' culture's general date, and that text goes between the Jet # delimiters.
-            Wh = "OparationDate < #" & Format(RetentionStartDate) & "#"
+            ' more than a year before now are removed. The date goes between the Jet # delimiters
+            ' year first, which Jet reads the same whatever the machine's culture.
+            Wh = "OparationDate < #" & RetentionStartDate.ToString("yyyy/MM/dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "#"
 
             ' 0 means every day. Otherwise the value is DayOfWeek plus 1, so 1 is Sunday, 2 is
             ' Monday (the default) and 7 is Saturday.
@@ -465,11 +465,11 @@ Module fccOldDataCleanUp
         End If
         ' ToString drops fractions of a second, so a one-second window is used instead of
         ' equality. For example, 10:15:30.4 is matched by ">= 10:15:30 AND < 10:15:31".
-        Wh = Wh & "CreateDate >= #" & LogData.CreateDate.ToString & "# AND "
-        Wh = Wh & "CreateDate < #" & LogData.CreateDate.AddSeconds(1).ToString & "# AND "
+        Wh = Wh & "CreateDate >= #" & LogData.CreateDate.ToString("yyyy/MM/dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "# AND "
+        Wh = Wh & "CreateDate < #" & LogData.CreateDate.AddSeconds(1).ToString("yyyy/MM/dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "# AND "
 
-        Wh = Wh & "UpdateDate >= #" & LogData.UpdateDate.ToString & "# AND "
-        Wh = Wh & "UpdateDate < #" & LogData.UpdateDate.AddSeconds(1).ToString & "# AND "
+        Wh = Wh & "UpdateDate >= #" & LogData.UpdateDate.ToString("yyyy/MM/dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "# AND "
+        Wh = Wh & "UpdateDate < #" & LogData.UpdateDate.AddSeconds(1).ToString("yyyy/MM/dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "# AND "
 
         If LogData.DriveName <> "" Then
             Wh = Wh & "DriveName = '" & LogData.DriveName.Replace("'", "''") & "' AND "

@@ -1,7 +1,7 @@
 ' Stand-in for the Jet OLE DB provider, which can't be had here: the System.Data.OleDb members that
 ' DBFunctionFccR and the programs call, handing the work to SQLite through Mono.Data.Sqlite.
-' It reads the part of Jet's dialect that the programs write: #date# literals (in the current
-' culture, or yyyy/m/d) and positional ? parameters. Dates are stored as yyyy-MM-dd HH:mm:ss.fff.
+' It reads the part of Jet's dialect that the programs write: #date# literals (month first, as Jet
+' reads them whatever the machine's culture, or yyyy/m/d) and positional ? parameters. Dates are stored as yyyy-MM-dd HH:mm:ss.fff.
 Imports System.Globalization
 Imports System.Text
 Imports Mono.Data.Sqlite
@@ -101,7 +101,7 @@ Namespace System.Data.OleDb
                     Dim close As Integer = text.IndexOf("#"c, i + 1)
                     If close < 0 Then Throw New FormatException("Unterminated date literal")
                     Dim name As String = "@jet" & cmd.Parameters.Count
-                    cmd.Parameters.AddWithValue(name, ToStored(DateTime.Parse(text.Substring(i + 1, close - i - 1), CultureInfo.CurrentCulture)))
+                    cmd.Parameters.AddWithValue(name, ToStored(DateTime.Parse(text.Substring(i + 1, close - i - 1), CultureInfo.InvariantCulture)))
                     sql.Append(name)
                     i = close
                 ElseIf Not inQuote AndAlso c = "?"c Then
