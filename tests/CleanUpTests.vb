@@ -61,11 +61,12 @@ Public Class CleanUpTests
         Settings("10", "0", "6")
         AddRow("C", "/w/old", 1, "u", "m", New Date(2025, 7, 1))
         AddRow("C", "/w/kept", 1, "u", "m", New Date(2025, 10, 1))
+        Dim Saved As String = Environment.GetEnvironmentVariable("LC_ALL")
         Environment.SetEnvironmentVariable("LC_ALL", "en_GB.UTF-8")
         Try
             Run(New Date(2026, 3, 5, 10, 0, 0))
         Finally
-            Environment.SetEnvironmentVariable("LC_ALL", Nothing)
+            Environment.SetEnvironmentVariable("LC_ALL", Saved)
         End Try
         Assert.True(WaitFor(Function() Count("FileName = '/w/old'") = 0, 20), "not purged")
         StopRequest()

@@ -1,7 +1,8 @@
 ' Stand-in for the Jet OLE DB provider, which can't be had here: the System.Data.OleDb members that
 ' DBFunctionFccR and the programs call, handing the work to SQLite through Mono.Data.Sqlite.
 ' It reads the part of Jet's dialect that the programs write: #date# literals (month first, as Jet
-' reads them whatever the machine's culture, or yyyy/m/d) and positional ? parameters. Dates are stored as yyyy-MM-dd HH:mm:ss.fff.
+' reads them whatever the machine's culture, or yyyy/m/d) and positional ? parameters. Dates are
+' stored as yyyy-MM-dd HH:mm:ss.fff.
 Imports System.Globalization
 Imports System.Text
 Imports Mono.Data.Sqlite
