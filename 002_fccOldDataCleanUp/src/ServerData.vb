@@ -4,8 +4,7 @@ Module ServerData
 
     Public Title1 As String
     ''' <summary>
-    ''' This key becomes the .sreg file path under CommonApplicationData. Main passes the same text
-    ''' as literals, so both must stay identical.
+    ''' This key becomes the .sreg file path under CommonApplicationData.
     ''' </summary>
     Public Const RegKey As String = "Software\FileCreateChecker\Server"
     Public Const RegIP As String = "IPAddress"

@@ -8,7 +8,7 @@ Module fccOldDataCleanUp
     ''' the configured hour it purges rows older than the retention period.
     ''' </summary>
     Public Sub main()
-        Dim Conter As Integer
+        Dim WakeCount As Integer
         Dim Wh As String
         Dim DelFlag As Boolean
         Dim DelRcrdCnt As Integer
@@ -31,30 +31,30 @@ Module fccOldDataCleanUp
         Dim RetentionStartDate As DateTime
         Dim CmpctExec As Boolean
 
-        Dim Sw As Boolean
-        Dim RTDelay As Integer
+        Dim PurgeDone As Boolean
+        Dim GroupPtr As Integer
 
-        Sw = False
-        Conter = 0
+        PurgeDone = False
+        WakeCount = 0
 
 
         ' One pass per iteration, followed by the 300000 ms (five minute) sleep at the bottom.
         Do
             ' The stop request is read on every wake and reset to "0" before exiting, so one
             ' request stops one instance.
-            If RegAccess7.GetReg("Software\FileCreateChecker\Server", "CleanUpEndRequerst") = "1" Then
-                RegAccess7.SetReg("Software\FileCreateChecker\Server", "CleanUpEndRequerst", "0")
+            If RegAccess7.GetReg(ServerData.RegKey, ServerData.RegCleanUpEndRequest) = "1" Then
+                RegAccess7.SetReg(ServerData.RegKey, ServerData.RegCleanUpEndRequest, "0")
                 End
             End If
 
-            Conter = Conter + 1
+            WakeCount = WakeCount + 1
             ' The pass runs when the counter reaches 13. The first run is after 12 sleeps (60
             ' minutes), then every 13 sleeps (65 minutes).
-            If Conter > 12 Then
-                Conter = 0
+            If WakeCount > 12 Then
+                WakeCount = 0
                 ' Raised while the database is open and busy, and set back to "0" after
                 ' compaction.
-                RegAccess7.SetReg("Software\FileCreateChecker\Server", "CleanUpworking", "1")
+                RegAccess7.SetReg(ServerData.RegKey, ServerData.RegCleanUpworking, "1")
                 CmpctExec = False
 
                 If DBFunctionFccR.DBOpen(DBFunctionFccR.cn1, ServerData.DBName, ServerData.DBPath, 801) = True Then
@@ -164,11 +164,11 @@ Module fccOldDataCleanUp
                                                                                                     RcrdCntLptr, "809") = True Then
                                                 ' A group of one has nothing to remove.
                                                 If RcrdCntLptr > 1 Then
-                                                    RTDelay = 0
+                                                    GroupPtr = 0
                                                     For DelRcrdCnt = 1 To RcrdCntLptr
                                                         If DBFunctionFccR.RecordGet(DBFunctionFccR.cn1, DBFunctionFccR.cmd2, DBFunctionFccR.dr2, ServerData.DBName, _
                                                                                                     "AccessInfo", Wh, _
-                                                                                                    RTDelay, "810") = True Then
+                                                                                                    GroupPtr, "810") = True Then
                                                             ' The first row of the group is kept. Deleting with
                                                             ' Wh here would also remove the kept row, which is
                                                             ' why the extras are marked one by one instead.
@@ -240,12 +240,12 @@ Module fccOldDataCleanUp
                     CompactDB("815")
                 End If
 
-                RegAccess7.SetReg("Software\FileCreateChecker\Server", "CleanUpworking", "0")
+                RegAccess7.SetReg(ServerData.RegKey, ServerData.RegCleanUpworking, "0")
 
             End If
 
             ' Get Timer timer
-            RegWk = RegAccess7.GetReg("Software\FileCreateChecker\Server", "RegTimerTime")
+            RegWk = RegAccess7.GetReg(ServerData.RegKey, ServerData.RegTimerTime)
             ' Defaults: hour 3, day 2, retention 12 months. They are re-read on every wake, so a
             ' change in the settings file takes effect without a restart.
             If RegWk <> "" Then
@@ -254,14 +254,14 @@ Module fccOldDataCleanUp
                 TimerTime = 3
             End If
 
-            RegWk = RegAccess7.GetReg("Software\FileCreateChecker\Server", "RegTimerDay")
+            RegWk = RegAccess7.GetReg(ServerData.RegKey, ServerData.RegTimerDay)
             If RegWk <> "" Then
                 TimerDay = Integer.Parse(RegWk)
             Else
                 TimerDay = 2
             End If
 
-            RegWk = RegAccess7.GetReg("Software\FileCreateChecker\Server", "RegTimerMonth")
+            RegWk = RegAccess7.GetReg(ServerData.RegKey, ServerData.RegTimerMonth)
             If RegWk <> "" Then
                 TimerMonth = Integer.Parse(RegWk)
             Else
@@ -283,17 +283,17 @@ Module fccOldDataCleanUp
                 ' about 12 wakes.
                 If Now.Hour = TimerTime Then                         ' Judge timing
                     ' Timuing OK
-                    If Sw = False Then                               ' First time of this day
+                    If PurgeDone = False Then                        ' First time of this day
                         ' Get log
 
                         If ServerData.DBPath <> "" Then
                             ' The stop request is checked again just before the long delete, so a
                             ' request made during the hour is honoured.
-                            If RegAccess7.GetReg("Software\FileCreateChecker\Server", "CleanUpEndRequerst") = "1" Then
-                                RegAccess7.SetReg("Software\FileCreateChecker\Server", "CleanUpEndRequerst", "0")
+                            If RegAccess7.GetReg(ServerData.RegKey, ServerData.RegCleanUpEndRequest) = "1" Then
+                                RegAccess7.SetReg(ServerData.RegKey, ServerData.RegCleanUpEndRequest, "0")
                                 End
                             End If
-                            RegAccess7.SetReg("Software\FileCreateChecker\Server", "CleanUpworking", "1")
+                            RegAccess7.SetReg(ServerData.RegKey, ServerData.RegCleanUpworking, "1")
                             ' From here, any database failure ends the process immediately and
                             ' leaves CleanUpworking at "1".
                             If DBFunctionFccR.DBOpen(DBFunctionFccR.cn1, ServerData.DBName, ServerData.DBPath, "1") = False Then
@@ -334,20 +334,20 @@ Module fccOldDataCleanUp
                             ' After a purge, compaction runs even if no row was old enough.
                             CompactDB("6")
 
-                            RegAccess7.SetReg("Software\FileCreateChecker\Server", "CleanUpworking", "0")
+                            RegAccess7.SetReg(ServerData.RegKey, ServerData.RegCleanUpworking, "0")
                         End If
 
                         ' Marks this hour as done, so the other wakes in the same hour skip the
                         ' purge.
-                        Sw = True
+                        PurgeDone = True
                     End If
                 Else
                     ' Leaving the hour or day clears the mark, so the next matching hour runs
                     ' again.
-                    Sw = False
+                    PurgeDone = False
                 End If
             Else
-                Sw = False
+                PurgeDone = False
             End If
 
             ' Five minutes.
@@ -496,10 +496,8 @@ Module fccOldDataCleanUp
         Dim JetEng As JRO.JetEngine
         Dim DBPath As String
         Dim DBTmpPath As String
-        Dim DBFullPath As String
-        Dim DBFullTmpPath As String
-        Dim Destination As String
-        Dim Source As String
+        Dim DBConnection As String
+        Dim DBTmpConnection As String
 
         JetEng = New JRO.JetEngineClass()
         CompactDB = True
@@ -509,15 +507,13 @@ Module fccOldDataCleanUp
             DBPath = ServerData.DBPath & "\fccDatabase.fcc"
             DBTmpPath = ServerData.DBPath & "\Compact_fccDatabase.fcc"
 
-            DBFullPath = "Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:Database Password='YOUR_DB_PASSWORD';Data Source=" & DBPath
-            DBFullTmpPath = "Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:Database Password='YOUR_DB_PASSWORD';Data Source=" & DBTmpPath
+            DBConnection = "Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:Database Password='YOUR_DB_PASSWORD';Data Source=" & DBPath
+            DBTmpConnection = "Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:Database Password='YOUR_DB_PASSWORD';Data Source=" & DBTmpPath
 
-            Destination = DBTmpPath
             ' CompactDatabase fails if the destination already exists, so any leftover from an
             ' earlier run is removed first.
-            System.IO.File.Delete(Destination)
-            Source = DBFullPath
-            JetEng.CompactDatabase(Source, DBFullTmpPath)
+            System.IO.File.Delete(DBTmpPath)
+            JetEng.CompactDatabase(DBConnection, DBTmpConnection)
 
             ' The original is overwritten only after the compaction has succeeded. If compaction
             ' fails, the original is left as it was.
