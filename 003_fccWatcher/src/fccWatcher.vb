@@ -32,7 +32,7 @@ Module fccWatcher
     <STAThread()>
     Public Sub main()
         Dim i As Integer
-        Dim wApp As New AppSettingsReader
+        Dim AppSettings As New AppSettingsReader
 
         ' GetProcessesByName also returns this process, so UBound is 0 only when it is the sole
         ' copy; any higher value means another copy already runs, and this one ends.
@@ -48,8 +48,6 @@ Module fccWatcher
         MachineName = System.Environment.MachineName
         'コンピュータ名のセット
         '  実行プログラムのパスのセット
-        Dim st As String
-        Dim Regmy As String
         ApPath = System.Windows.Forms.Application.StartupPath
         '  ワークパスのセット
         WkPath = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\FileCreateChecker\Client\Work_SendData_of_Fcc_" & UserName
@@ -60,7 +58,7 @@ Module fccWatcher
         ' 監視間隔
         Intvl = 1                                               ' 初期値
         Try
-            ConfigWk = wApp.GetValue("Intvl", GetType(String)).ToString()
+            ConfigWk = AppSettings.GetValue("Intvl", GetType(String)).ToString()
             If IsNumeric(ConfigWk) Then
                 Intvl = Integer.Parse(ConfigWk)                 ' 監視間隔
             End If
@@ -71,7 +69,7 @@ Module fccWatcher
         ' 送信バッファページ数 
         BufPage = MaxSSS                                        ' 初期値
         Try
-            ConfigWk = wApp.GetValue("BufPage", GetType(String)).ToString()
+            ConfigWk = AppSettings.GetValue("BufPage", GetType(String)).ToString()
             If IsNumeric(ConfigWk) Then
                 ' IsNumeric accepts values such as "1.5" that Integer.Parse rejects; the exception
                 ' is caught and the default is kept.
@@ -86,15 +84,11 @@ Module fccWatcher
         IP = "127.0.0.1"
         PortNo = 49300
         Try
-            st = "Software\FileCreateChecker\Client"
-            Regmy = "IP"
-            RegWk = GetReg(st, Regmy)
+            RegWk = GetReg(ClientRegKey, "IP")
             If RegWk <> "" Then
                 IP = RegWk
             End If
-            st = "Software\FileCreateChecker\Client"
-            Regmy = "Port"
-            RegWk = GetReg(st, Regmy)
+            RegWk = GetReg(ClientRegKey, "Port")
             If RegWk <> "" Then
                 ' A non-numeric port throws here; the IP already read is kept and the port stays
                 ' 49300.
@@ -105,25 +99,19 @@ Module fccWatcher
         End Try
         '    ゼロファイル作成のデータセット
         ZeroFileSend = True            ' 初期値
-        st = "Software\FileCreateChecker\Client"
-        Regmy = "ZeroFileSend"
-        RegWk = GetReg(st, Regmy)
+        RegWk = GetReg(ClientRegKey, "ZeroFileSend")
         ' An empty value or "Y" keeps the default True; any other value turns it off. The three
         ' watch flags below follow the same rule.
         If (RegWk <> "Y") And (RegWk <> "") Then
             ZeroFileSend = False
         End If
         '    FDD監視従属キーの値をセット
-        st = "Software\FileCreateChecker\Client"
-        Regmy = "FDDTreat"
-        FDDTreat = GetReg(st, Regmy)
+        FDDTreat = GetReg(ClientRegKey, "FDDTreat")
 
         '    FDD監視パス数をセット
         Try
-            st = "Software\FileCreateChecker\Client"
-            Regmy = "FDDCount"
             ' A missing or non-numeric count means no FDD paths are watched.
-            FDDCount = Integer.Parse(GetReg(st, Regmy))
+            FDDCount = Integer.Parse(GetReg(ClientRegKey, "FDDCount"))
         Catch ex As Exception
             FDDCount = 0
         End Try
@@ -134,9 +122,7 @@ Module fccWatcher
                 ' Drive names are 1-based and index 0 stays unused. The first empty name ends the
                 ' list, e.g. FDDCount 3 with name 2 empty leaves FDDCount 1.
                 For i = 1 To FDDCount
-                    st = "Software\FileCreateChecker\Client"
-                    Regmy = "FDDDriveName" & i.ToString
-                    FDDDriveName(i) = GetReg(st, Regmy)
+                    FDDDriveName(i) = GetReg(ClientRegKey, "FDDDriveName" & i.ToString)
                     If FDDDriveName(i) = "" Then
                         FDDCount = i - 1
                         ReDim Preserve FDDDriveName(FDDCount)
@@ -150,48 +136,36 @@ Module fccWatcher
 
         End If
         '    HDD監視従属キーの値をセット
-        st = "Software\FileCreateChecker\Client"
-        Regmy = "HDDTreat"
-        HDDTreat = GetReg(st, Regmy)
+        HDDTreat = GetReg(ClientRegKey, "HDDTreat")
 
         '    ネットワークドライブ監視従属キーの値をセット
-        st = "Software\FileCreateChecker\Client"
-        Regmy = "NetDTreat"
-        NetDTreat = GetReg(st, Regmy)
+        NetDTreat = GetReg(ClientRegKey, "NetDTreat")
 
         '    ラムディスク監視従属キーの値をセット
-        st = "Software\FileCreateChecker\Client"
-        Regmy = "RamDTreat"
-        RamDTreat = GetReg(st, Regmy)
+        RamDTreat = GetReg(ClientRegKey, "RamDTreat")
 
         '    変更監視属性のデータをセット
         ChangeWatch = True
-        st = "Software\FileCreateChecker\Client"
-        Regmy = "ChangeWatch"
-        RegWk = GetReg(st, Regmy)
+        RegWk = GetReg(ClientRegKey, "ChangeWatch")
         If (RegWk <> "Y") And (RegWk <> "") Then
             ChangeWatch = False
         End If
         '    削除監視属性のデータをセット
         DeleteWatch = True
-        st = "Software\FileCreateChecker\Client"
-        Regmy = "Deletewatch"
-        RegWk = GetReg(st, Regmy)
+        RegWk = GetReg(ClientRegKey, "Deletewatch")
         If (RegWk <> "Y") And (RegWk <> "") Then
             DeleteWatch = False
         End If
         '    リネーム監視属性のデータをセット
         RenameWatch = True
-        st = "Software\FileCreateChecker\Client"
-        Regmy = "RenameWatch"
-        RegWk = GetReg(st, Regmy)
+        RegWk = GetReg(ClientRegKey, "RenameWatch")
         If (RegWk <> "Y") And (RegWk <> "") Then
             RenameWatch = False
         End If
         '    ファイル送信の間隔（msec)
         TimerIntvl = 2000                        ' 初期値
         Try
-            ConfigWk = wApp.GetValue("TMINTVL", GetType(String)).ToString()
+            ConfigWk = AppSettings.GetValue("TMINTVL", GetType(String)).ToString()
             TimerIntvl = Integer.Parse(ConfigWk) ' タイマインターバル（ミリ秒）
         Catch ex As Exception
 
@@ -200,9 +174,9 @@ Module fccWatcher
         EndIntvl = 3                              ' 初期値
         KickLoop = 10                             ' 初期値
         Try
-            ConfigWk = wApp.GetValue("EndIntvl", GetType(String)).ToString()
+            ConfigWk = AppSettings.GetValue("EndIntvl", GetType(String)).ToString()
             EndIntvl = Integer.Parse(ConfigWk)   ' EndIntvlの値をセット
-            ConfigWk = wApp.GetValue("KickLoop", GetType(String)).ToString()
+            ConfigWk = AppSettings.GetValue("KickLoop", GetType(String)).ToString()
             KickLoop = Integer.Parse(ConfigWk)   ' KickLoopの値をセット
         Catch ex As Exception
 
@@ -269,7 +243,7 @@ Module fccWatcher
         Next
     End Function
 
-    Public Sub ProcessFork(ByVal Fork As Boolean, ByVal Dvn As String, ByVal ExeName As String)
+    Public Sub ProcessFork(ByVal Fork As Boolean, ByVal ExePath As String, ByVal ExeName As String)
         Dim i As Integer
         Dim ProcessID As Integer
 
@@ -279,15 +253,12 @@ Module fccWatcher
             Exit Sub                                    ' 指定されたステータスまたっている
         End If
         If Fork Then
-            Dim F As System.Diagnostics.Process = System.Diagnostics.Process.Start _
-            (Dvn)                                       ' スタートしてみる
+            System.Diagnostics.Process.Start(ExePath)   ' スタートしてみる
         Else
             ' If the process is gone before GetProcessById or Kill, the error jumps straight to
             ' the wait loop.
             On Error GoTo TheEnd                        ' GO STOP
-            Dim jk As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessById _
-                (ProcessID)
-            jk.Kill()
+            System.Diagnostics.Process.GetProcessById(ProcessID).Kill()
         End If
 TheEnd:
         ' Waits at most 10 x 500 ms = 5 seconds for the wanted state, then returns without error
