@@ -15,7 +15,7 @@ Partial Public Class frmConsole
     '*******************************************************************************
     Private Sub DataEdit(ByVal SQL As String, ByVal SNo As String, ByRef ICnt As Integer)
         Dim Md1 As Boolean
-        Dim Rc1, i1, j1, RecCnt, WW1 As Integer
+        Dim Rc1, i1, j1, RecCnt, RcrdPtr As Integer
 
         RecCnt = 0
 
@@ -50,7 +50,7 @@ Partial Public Class frmConsole
                 ReDim Preserve AccessInfoTbl(AccessInfoTblCount)
             End If
 
-            WW1 = 0
+            RcrdPtr = 0
 
             If (RecCnt > 0) Then
                 For Rc1 = 1 To RecCnt
@@ -61,7 +61,7 @@ Partial Public Class frmConsole
                         Exit For
                     End If
 
-                    If (RecordGet(cn1, cmd1, dr1, DBName, "AccessInfo", SQL, WW1, SNo) = False) Then
+                    If (RecordGet(cn1, cmd1, dr1, DBName, "AccessInfo", SQL, RcrdPtr, SNo) = False) Then
                         End
                     End If
 
@@ -82,30 +82,29 @@ StartCheck1:
         Md1 = False
         If (AccessInfoTblCount > 0) Then
             For j1 = 1 To AccessInfoTblCount
-                i1 = j1
-                If (AccessInfoTbl(i1).Kind = "M") Then
+                If (AccessInfoTbl(j1).Kind = "M") Then
                     For Rc1 = 1 To AccessInfoTblCount
                         If (AccessInfoTbl(Rc1).Kind = "C" AndAlso _
-                            AccessInfoTbl(i1).FileName = AccessInfoTbl(Rc1).FileName AndAlso _
-                            AccessInfoTbl(i1).UserName = AccessInfoTbl(Rc1).UserName AndAlso _
-                            AccessInfoTbl(i1).MachineName = AccessInfoTbl(Rc1).MachineName AndAlso _
-                            AccessInfoTbl(i1).SerialNo = AccessInfoTbl(Rc1).SerialNo AndAlso _
-                            AccessInfoTbl(i1).DriveName = AccessInfoTbl(Rc1).DriveName AndAlso _
-                            AccessInfoTbl(i1).VolLabel = AccessInfoTbl(Rc1).VolLabel AndAlso _
-                            AccessInfoTbl(i1).FileSystem = AccessInfoTbl(Rc1).FileSystem AndAlso _
-                            AccessInfoTbl(i1).FileSize = AccessInfoTbl(Rc1).FileSize AndAlso _
-                            AccessInfoTbl(i1).CreateDate.Year = AccessInfoTbl(Rc1).CreateDate.Year AndAlso _
-                            AccessInfoTbl(i1).CreateDate.Month = AccessInfoTbl(Rc1).CreateDate.Month AndAlso _
-                            AccessInfoTbl(i1).CreateDate.Day = AccessInfoTbl(Rc1).CreateDate.Day AndAlso _
-                            AccessInfoTbl(i1).CreateDate.Hour = AccessInfoTbl(Rc1).CreateDate.Hour AndAlso _
-                            AccessInfoTbl(i1).CreateDate.Minute = AccessInfoTbl(Rc1).CreateDate.Minute AndAlso _
-                            AccessInfoTbl(i1).CreateDate.Second = AccessInfoTbl(Rc1).CreateDate.Second AndAlso _
-                            AccessInfoTbl(i1).UpdateDate.Year = AccessInfoTbl(Rc1).UpdateDate.Year AndAlso _
-                            AccessInfoTbl(i1).UpdateDate.Month = AccessInfoTbl(Rc1).UpdateDate.Month AndAlso _
-                            AccessInfoTbl(i1).UpdateDate.Day = AccessInfoTbl(Rc1).UpdateDate.Day AndAlso _
-                            AccessInfoTbl(i1).UpdateDate.Hour = AccessInfoTbl(Rc1).UpdateDate.Hour AndAlso _
-                            AccessInfoTbl(i1).UpdateDate.Minute = AccessInfoTbl(Rc1).UpdateDate.Minute AndAlso _
-                            AccessInfoTbl(i1).UpdateDate.Second = AccessInfoTbl(Rc1).UpdateDate.Second) Then
+                            AccessInfoTbl(j1).FileName = AccessInfoTbl(Rc1).FileName AndAlso _
+                            AccessInfoTbl(j1).UserName = AccessInfoTbl(Rc1).UserName AndAlso _
+                            AccessInfoTbl(j1).MachineName = AccessInfoTbl(Rc1).MachineName AndAlso _
+                            AccessInfoTbl(j1).SerialNo = AccessInfoTbl(Rc1).SerialNo AndAlso _
+                            AccessInfoTbl(j1).DriveName = AccessInfoTbl(Rc1).DriveName AndAlso _
+                            AccessInfoTbl(j1).VolLabel = AccessInfoTbl(Rc1).VolLabel AndAlso _
+                            AccessInfoTbl(j1).FileSystem = AccessInfoTbl(Rc1).FileSystem AndAlso _
+                            AccessInfoTbl(j1).FileSize = AccessInfoTbl(Rc1).FileSize AndAlso _
+                            AccessInfoTbl(j1).CreateDate.Year = AccessInfoTbl(Rc1).CreateDate.Year AndAlso _
+                            AccessInfoTbl(j1).CreateDate.Month = AccessInfoTbl(Rc1).CreateDate.Month AndAlso _
+                            AccessInfoTbl(j1).CreateDate.Day = AccessInfoTbl(Rc1).CreateDate.Day AndAlso _
+                            AccessInfoTbl(j1).CreateDate.Hour = AccessInfoTbl(Rc1).CreateDate.Hour AndAlso _
+                            AccessInfoTbl(j1).CreateDate.Minute = AccessInfoTbl(Rc1).CreateDate.Minute AndAlso _
+                            AccessInfoTbl(j1).CreateDate.Second = AccessInfoTbl(Rc1).CreateDate.Second AndAlso _
+                            AccessInfoTbl(j1).UpdateDate.Year = AccessInfoTbl(Rc1).UpdateDate.Year AndAlso _
+                            AccessInfoTbl(j1).UpdateDate.Month = AccessInfoTbl(Rc1).UpdateDate.Month AndAlso _
+                            AccessInfoTbl(j1).UpdateDate.Day = AccessInfoTbl(Rc1).UpdateDate.Day AndAlso _
+                            AccessInfoTbl(j1).UpdateDate.Hour = AccessInfoTbl(Rc1).UpdateDate.Hour AndAlso _
+                            AccessInfoTbl(j1).UpdateDate.Minute = AccessInfoTbl(Rc1).UpdateDate.Minute AndAlso _
+                            AccessInfoTbl(j1).UpdateDate.Second = AccessInfoTbl(Rc1).UpdateDate.Second) Then
 
                             AccessInfoTbl(j1).Kind = "W"
                             Md1 = True
@@ -122,8 +121,7 @@ StartCheck1:
                 ' read slot, so no unread entry is overwritten.
                 Rc1 = 0
                 For j1 = 1 To AccessInfoTblCount
-                    i1 = j1
-                    If (AccessInfoTbl(i1).Kind <> "W") Then
+                    If (AccessInfoTbl(j1).Kind <> "W") Then
                         Rc1 = Rc1 + 1
                         AccessInfoTbl(Rc1) = AccessInfoTbl(j1)
                     End If
@@ -150,31 +148,30 @@ StartCheck2:
         Md1 = False
         If (AccessInfoTblCount > 0) Then
             For j1 = 1 To AccessInfoTblCount
-                i1 = j1
-                If (AccessInfoTbl(i1).Kind = "M") Then
+                If (AccessInfoTbl(j1).Kind = "M") Then
                     For Rc1 = 1 To AccessInfoTblCount
                         If (Rc1 <> j1 AndAlso _
                             AccessInfoTbl(Rc1).Kind = "M" AndAlso _
-                            AccessInfoTbl(i1).FileName = AccessInfoTbl(Rc1).FileName AndAlso _
-                            AccessInfoTbl(i1).UserName = AccessInfoTbl(Rc1).UserName AndAlso _
-                            AccessInfoTbl(i1).MachineName = AccessInfoTbl(Rc1).MachineName AndAlso _
-                            AccessInfoTbl(i1).SerialNo = AccessInfoTbl(Rc1).SerialNo AndAlso _
-                            AccessInfoTbl(i1).DriveName = AccessInfoTbl(Rc1).DriveName AndAlso _
-                            AccessInfoTbl(i1).VolLabel = AccessInfoTbl(Rc1).VolLabel AndAlso _
-                            AccessInfoTbl(i1).FileSystem = AccessInfoTbl(Rc1).FileSystem AndAlso _
-                            AccessInfoTbl(i1).FileSize = AccessInfoTbl(Rc1).FileSize AndAlso _
-                            AccessInfoTbl(i1).CreateDate.Year = AccessInfoTbl(Rc1).CreateDate.Year AndAlso _
-                            AccessInfoTbl(i1).CreateDate.Month = AccessInfoTbl(Rc1).CreateDate.Month AndAlso _
-                            AccessInfoTbl(i1).CreateDate.Day = AccessInfoTbl(Rc1).CreateDate.Day AndAlso _
-                            AccessInfoTbl(i1).CreateDate.Hour = AccessInfoTbl(Rc1).CreateDate.Hour AndAlso _
-                            AccessInfoTbl(i1).CreateDate.Minute = AccessInfoTbl(Rc1).CreateDate.Minute AndAlso _
-                            AccessInfoTbl(i1).CreateDate.Second = AccessInfoTbl(Rc1).CreateDate.Second AndAlso _
-                            AccessInfoTbl(i1).UpdateDate.Year = AccessInfoTbl(Rc1).UpdateDate.Year AndAlso _
-                            AccessInfoTbl(i1).UpdateDate.Month = AccessInfoTbl(Rc1).UpdateDate.Month AndAlso _
-                            AccessInfoTbl(i1).UpdateDate.Day = AccessInfoTbl(Rc1).UpdateDate.Day AndAlso _
-                            AccessInfoTbl(i1).UpdateDate.Hour = AccessInfoTbl(Rc1).UpdateDate.Hour AndAlso _
-                            AccessInfoTbl(i1).UpdateDate.Minute = AccessInfoTbl(Rc1).UpdateDate.Minute AndAlso _
-                            AccessInfoTbl(i1).UpdateDate.Second = AccessInfoTbl(Rc1).UpdateDate.Second) Then
+                            AccessInfoTbl(j1).FileName = AccessInfoTbl(Rc1).FileName AndAlso _
+                            AccessInfoTbl(j1).UserName = AccessInfoTbl(Rc1).UserName AndAlso _
+                            AccessInfoTbl(j1).MachineName = AccessInfoTbl(Rc1).MachineName AndAlso _
+                            AccessInfoTbl(j1).SerialNo = AccessInfoTbl(Rc1).SerialNo AndAlso _
+                            AccessInfoTbl(j1).DriveName = AccessInfoTbl(Rc1).DriveName AndAlso _
+                            AccessInfoTbl(j1).VolLabel = AccessInfoTbl(Rc1).VolLabel AndAlso _
+                            AccessInfoTbl(j1).FileSystem = AccessInfoTbl(Rc1).FileSystem AndAlso _
+                            AccessInfoTbl(j1).FileSize = AccessInfoTbl(Rc1).FileSize AndAlso _
+                            AccessInfoTbl(j1).CreateDate.Year = AccessInfoTbl(Rc1).CreateDate.Year AndAlso _
+                            AccessInfoTbl(j1).CreateDate.Month = AccessInfoTbl(Rc1).CreateDate.Month AndAlso _
+                            AccessInfoTbl(j1).CreateDate.Day = AccessInfoTbl(Rc1).CreateDate.Day AndAlso _
+                            AccessInfoTbl(j1).CreateDate.Hour = AccessInfoTbl(Rc1).CreateDate.Hour AndAlso _
+                            AccessInfoTbl(j1).CreateDate.Minute = AccessInfoTbl(Rc1).CreateDate.Minute AndAlso _
+                            AccessInfoTbl(j1).CreateDate.Second = AccessInfoTbl(Rc1).CreateDate.Second AndAlso _
+                            AccessInfoTbl(j1).UpdateDate.Year = AccessInfoTbl(Rc1).UpdateDate.Year AndAlso _
+                            AccessInfoTbl(j1).UpdateDate.Month = AccessInfoTbl(Rc1).UpdateDate.Month AndAlso _
+                            AccessInfoTbl(j1).UpdateDate.Day = AccessInfoTbl(Rc1).UpdateDate.Day AndAlso _
+                            AccessInfoTbl(j1).UpdateDate.Hour = AccessInfoTbl(Rc1).UpdateDate.Hour AndAlso _
+                            AccessInfoTbl(j1).UpdateDate.Minute = AccessInfoTbl(Rc1).UpdateDate.Minute AndAlso _
+                            AccessInfoTbl(j1).UpdateDate.Second = AccessInfoTbl(Rc1).UpdateDate.Second) Then
 
                             AccessInfoTbl(j1).Kind = "W"
                             Md1 = True
@@ -189,8 +186,7 @@ StartCheck2:
             If (Md1 = True) Then
                 j1 = 0
                 For Rc1 = 1 To AccessInfoTblCount
-                    i1 = Rc1
-                    If (AccessInfoTbl(i1).Kind <> "W") Then
+                    If (AccessInfoTbl(Rc1).Kind <> "W") Then
                         j1 = j1 + 1
                         AccessInfoTbl(j1) = AccessInfoTbl(Rc1)
                     End If
@@ -288,12 +284,9 @@ ExitProc1:
     'ＴＢＬに設定
     '*******************************************************************************
     Private Sub AccessInfoSet(ByVal i As Integer)
-        Dim I0 As Integer
-
         ' Column ordinals 0–18 must match the column order of the query behind dr1. Columns 1–3,
         ' 9, 12–14, 17 and 18 are read with no null check. Text columns that are null become "".
-        I0 = i
-        With AccessInfoTbl(I0)
+        With AccessInfoTbl(i)
 
             '種類
             If (dr1.IsDBNull(0) = False) Then
