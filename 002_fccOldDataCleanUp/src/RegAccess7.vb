@@ -29,16 +29,15 @@ Module RegAccess7
         Dim Result As String = ""
 
         Try
-            Dim FilePath As String
-            Dim RetVal As Int32
+            Dim Buffer As String
 
             ' Declare passes a ByVal String as a buffer the API can fill. With 255 characters,
             ' values are limited to 254 characters.
-            FilePath = Space(255)
-            RetVal = GetPrivateProfileString(ApName, KeyName, Defaults, FilePath, Len(FilePath), Filename)
+            Buffer = Space(255)
+            GetPrivateProfileString(ApName, KeyName, Defaults, Buffer, Len(Buffer), Filename)
             ' The value ends at the first NUL. If no NUL is found, Left throws, and the result
             ' stays "".
-            Result = Left(FilePath, InStr(FilePath, Chr(0)) - 1)
+            Result = Left(Buffer, InStr(Buffer, Chr(0)) - 1)
         Catch ex As Exception
 
         End Try
